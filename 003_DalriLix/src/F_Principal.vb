@@ -103,7 +103,7 @@ Friend Class F_Principal
     End Sub
     Private Sub M_Articles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles M_Articles.Click
-        Dim FORM As New F_ConsultesMF
+        Dim FORM As New F_ArticlesMF
         FORM.MdiParent = Me
         FORM.WindowState = FormWindowState.Maximized
         FORM.Show()

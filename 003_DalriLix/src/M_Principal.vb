@@ -122,7 +122,7 @@ Module M_Principal
     Private Function FormulariObert(ByVal formulari As Form) As Boolean
 
         For Each myForm As Form In My.Application.OpenForms
-            If myForm Is F_Hello Then
+            If myForm Is formulari Then
                 Return True
             End If
         Next
