@@ -1,4 +1,5 @@
 Imports System.Collections.Generic
+Imports System.Linq
 Imports System.Drawing.Printing
 
 ''' <summary>
@@ -123,10 +124,9 @@ Public Class DataGridViewPrinter
     Private Sub Preparar(ByVal g As Graphics, ByVal AmpleUtil As Single)
         Columnes = New List(Of DataGridViewColumn)
         Amplades = New List(Of Single)
-        Dim Columna As DataGridViewColumn = Graella.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
         Dim Total As Single = 0
         AlcadaFila = g.MeasureString("Ág", Graella.Font).Height + 6
-        While Columna IsNot Nothing
+        For Each Columna As DataGridViewColumn In Graella.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex)
             Dim Ample As Single = g.MeasureString(Columna.HeaderText, Graella.Font).Width
             For Each Fila As DataGridViewRow In Graella.Rows
                 If Not Fila.IsNewRow Then Ample = Math.Max(Ample, g.MeasureString(TextCella(Fila.Cells(Columna.Index)), Graella.Font).Width)
@@ -134,8 +134,7 @@ Public Class DataGridViewPrinter
             Columnes.Add(Columna)
             Amplades.Add(Ample + 8)
             Total += Ample + 8
-            Columna = Graella.Columns.GetNextColumn(Columna, DataGridViewElementStates.Visible, DataGridViewElementStates.None)
-        End While
+        Next
         If Total > AmpleUtil Then
             For i As Integer = 0 To Amplades.Count - 1
                 Amplades(i) = Amplades(i) * AmpleUtil / Total

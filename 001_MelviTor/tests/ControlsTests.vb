@@ -53,13 +53,16 @@ Public Class ControlsTests
         Dim MesPagines As Boolean = True
         While MesPagines
             Pagines += 1
-            Using Pagina As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(Pagina)
+            Dim Paper As PaperSize = Document.DefaultPageSettings.PaperSize
+            Using Pagina As New Bitmap(Paper.Width, Paper.Height), g As Graphics = Graphics.FromImage(Pagina)
                 g.Clear(Color.White)
                 MesPagines = Impressora.DrawDataGridView(g)
                 Dim Trobades As New HashSet(Of Integer)
                 For y As Integer = 0 To Pagina.Height - 1 Step 2
-                    Dim Pixel As Color = Pagina.GetPixel(60, y)
-                    If Pixel.G = 200 AndAlso Pixel.B = 100 AndAlso Pixel.R >= 1 AndAlso Pixel.R <= Files Then Trobades.Add(Pixel.R)
+                    For x As Integer = 0 To 400 Step 4
+                        Dim Pixel As Color = Pagina.GetPixel(x, y)
+                        If Pixel.G = 200 AndAlso Pixel.B = 100 AndAlso Pixel.R >= 1 AndAlso Pixel.R <= Files Then Trobades.Add(Pixel.R)
+                    Next
                 Next
                 For Each Fila As Integer In Trobades
                     Vistes(Fila) += 1

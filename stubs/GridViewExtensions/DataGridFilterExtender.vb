@@ -4,6 +4,7 @@
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.Data
+Imports System.Linq
 
 Namespace GridViewExtensions
 
@@ -109,16 +110,14 @@ Namespace GridViewExtensions
             Next
             _boxes.Clear()
             If Visibles Then
-                Dim Columna As DataGridViewColumn = _grid.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
-                While Columna IsNot Nothing
+                For Each Columna As DataGridViewColumn In _grid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex)
                     Dim Box As New TextBox With {.Tag = Columna.Name, .Name = "Filtre_" & Columna.Name}
                     If Textos.ContainsKey(Columna.Name) Then Box.Text = Textos(Columna.Name)
                     AddHandler Box.TextChanged, Sub() Aplicar()
                     _boxes.Add(Box)
                     _grid.Parent.Controls.Add(Box)
                     Box.BringToFront()
-                    Columna = _grid.Columns.GetNextColumn(Columna, DataGridViewElementStates.Visible, DataGridViewElementStates.None)
-                End While
+                Next
             End If
             Dim Alcada As Integer = If(_boxes.Count > 0, _boxes(0).Height, 0)
             If AutoAdjustGridPosition AndAlso Alcada <> _shift Then

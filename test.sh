@@ -1,0 +1,24 @@
+#!/usr/bin/env bash
+# Builds everything and runs every test of MelviTor, JaltaTor and DalriLix under Mono, with the
+# services they need (services.sh) and a CUPS PDF printer; ends with a line "N passed, N failed".
+set -u
+here=$(cd "$(dirname "$0")" && pwd)
+if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"; fi
+dotnet build "$here/DalriLix.sln" -nologo -v q || { echo "0 passed, 1 failed"; exit 1; }
+source "$here/services.sh"
+pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
+lpstat -d 2>/dev/null | grep -q PDF || { lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF; }
+export MONO_IOMAP=all LANG=ca_ES.UTF-8
+runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
+passed=0; failed=0
+for t in 001_MelviTor/tests/bin/Debug/net48/MelviTor.Tests.dll 002_JaltaTor/tests/bin/Debug/net48/JaltaTor.Tests.dll 003_DalriLix/tests/bin/Debug/net48/DalriLix.Tests.dll; do
+  out=$(mono "$runner" "$here/$t" < /dev/null 2>&1 | grep -v -E "Gtk-WARNING|fallback 'C' locale|X locale modifiers")
+  echo "$out"
+  line=$(echo "$out" | grep -E "Total: [0-9]+, Errors" | tail -1)
+  if [ -z "$line" ]; then echo "$t: the runner gave no summary"; failed=$((failed + 1)); continue; fi
+  n() { echo "$line" | sed -E "s/.*$1: ([0-9]+).*/\1/"; }
+  passed=$((passed + $(n Total) - $(n Errors) - $(n Failed) - $(n Skipped)))
+  failed=$((failed + $(n Errors) + $(n Failed)))
+done
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]
