@@ -154,6 +154,14 @@ Public Class Programa
                   End Function)
     End Function
 
+    ''' <summary>A shortcut key pressed on the main window.</summary>
+    Public Shared Sub Drecera(Tecles As Keys)
+        Ui(Sub()
+               Dim Missatge = Message.Create(Principal.Handle, &H104, New IntPtr(Tecles And Keys.KeyCode), IntPtr.Zero)
+               Principal.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Principal, {Missatge, Tecles})
+           End Sub)
+    End Sub
+
     ''' <summary>Calls a private handler or method of the program.</summary>
     Public Shared Function Cridar(Objecte As Object, Nom As String, ParamArray Arguments() As Object) As Object
         Return Ui(Function() Objecte.GetType().GetMethod(Nom, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Objecte, Arguments))
