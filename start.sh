@@ -9,4 +9,4 @@ for db in 'C:\FP\dbf\' 'C:\FP\dbf01\' 'C:\FP\dbf02\'; do psql_ -d "$db" -f "$her
 # The program's c:\ paths: MONO_IOMAP=all finds them as ./c:/... under the working folder.
 rm -rf "$here/run" && mkdir -p "$here/run/c:" && cp -r "$here/003_DalriLix/settings/." "$here/run/c:/"
 cd "$here/run"
-MONO_IOMAP=all LANG=ca_ES.UTF-8 exec mono "$here/003_DalriLix/src/bin/Release/net48/DalriLix.exe"
+MONO_IOMAP=all LANG=ca_ES.UTF-8 LC_NUMERIC=C exec mono "$here/003_DalriLix/src/bin/Release/net48/DalriLix.exe"

@@ -8,7 +8,7 @@ dotnet build "$here/DalriLix.sln" -nologo -v q || { echo "0 passed, 1 failed"; e
 source "$here/services.sh"
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
 lpstat -d 2>/dev/null | grep -q PDF || { lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF; }
-export MONO_IOMAP=all LANG=ca_ES.UTF-8
+export MONO_IOMAP=all LANG=ca_ES.UTF-8 LC_NUMERIC=C
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
 passed=0; failed=0
 for t in 001_MelviTor/tests/bin/Debug/net48/MelviTor.Tests.dll 002_JaltaTor/tests/bin/Debug/net48/JaltaTor.Tests.dll 003_DalriLix/tests/bin/Debug/net48/DalriLix.Tests.dll; do

@@ -86,7 +86,7 @@ Public Class Programa
             Vistos.Add(Dialeg.Text & ": " & If(Camp Is Nothing, "", Camp.GetValue(Dialeg)))
             Dim Botons = Controls(Dialeg).OfType(Of Button)()
             If Resposta.Contains("/") Then
-                Controls(Dialeg).OfType(Of ComboBox)().First().Text = Resposta
+                Controls(Dialeg).OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).OrderBy(Function(c) c.Top).First().Text = Resposta
                 Botons.First(Function(b) b.Text = "Save" OrElse b.Text = "Open" OrElse b.Text = "&Open").PerformClick()
             Else
                 Botons.First(Function(b) b.Text.Replace("&", "") = Resposta).PerformClick()
