@@ -1,9 +1,16 @@
 #!/usr/bin/env bash
 # Builds everything and runs every test of MelviTor, JaltaTor and DalriLix under Mono, with the
-# services they need (services.sh) and a CUPS PDF printer; ends with a line "N passed, N failed".
+# services they need (services.sh), a CUPS PDF printer and Xvfb when no DISPLAY is set; ends with
+# a line "N passed, N failed".
 set -u
 here=$(cd "$(dirname "$0")" && pwd)
-if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"; fi
+if [ -z "${DISPLAY:-}" ]; then
+  displayfile=$(mktemp)
+  Xvfb -displayfd 5 -screen 0 1280x1024x24 5>"$displayfile" 2>/dev/null & xvfb=$!
+  trap 'kill $xvfb' EXIT
+  until [ -s "$displayfile" ]; do sleep 0.1; done
+  export DISPLAY=:$(cat "$displayfile")
+fi
 dotnet build "$here/DalriLix.sln" -nologo -v q || { echo "0 passed, 1 failed"; exit 1; }
 source "$here/services.sh"
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd

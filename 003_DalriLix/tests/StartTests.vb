@@ -9,7 +9,9 @@ Public Class StartTests
 
     <Fact>
     Public Sub TheProgramStartsOnlineWithTheCompanyInTheMenuAndNoLicence()
-        Assert.Equal("DalriLix 1.06", Programa.Ui(Function() Programa.Principal.Text))
+        ' Mono adds a maximized screen's title to it.
+        Assert.StartsWith("DalriLix 1.06", Programa.Ui(Function() Programa.Principal.Text))
+        Assert.DoesNotContain("OFFLINE", Programa.Ui(Function() Programa.Principal.Text))
         Assert.Equal("01: Empresa U", Programa.Ui(Function() Programa.Principal.M_Empresa.Text))
         Assert.True(M_Principal.Modus_En_Linia)
         Assert.Equal("", M_Principal.Gracia_loc)
