@@ -27,7 +27,8 @@ Public Class F_EmpresaSel
     End Sub
 
     Private Sub G_Empreses_DoubleClick(sender As Object, e As EventArgs) Handles G_Empreses.DoubleClick
-        Seleccionar()
+        ' The grid goes on handling the double click after this, so the form closes afterwards.
+        BeginInvoke(New MethodInvoker(AddressOf Seleccionar))
     End Sub
 
     Private Sub G_Empreses_KeyDown(sender As Object, e As KeyEventArgs) Handles G_Empreses.KeyDown

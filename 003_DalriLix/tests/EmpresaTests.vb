@@ -11,7 +11,8 @@ Public Class EmpresaTests
         Dim S = Programa.Pantalla(Of F_EmpresaSel)()
         Assert.Equal({"01", "02"}, Programa.Ui(Function() S.G_Empreses.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("CODEMP").Value)).ToArray()))
         Programa.Ui(Sub() S.G_Empreses.CurrentCell = S.G_Empreses.Rows(1).Cells(0))
-        Programa.Cridar(S, "G_Empreses_DoubleClick", S.G_Empreses, EventArgs.Empty)
+        Programa.Cridar(S.G_Empreses, "OnDoubleClick", EventArgs.Empty)
+        Programa.Ui(Sub() Application.DoEvents())
 
         Assert.Equal("02: Empresa Dos", Programa.Ui(Function() Programa.Principal.M_Empresa.Text))
         Assert.True(S.IsDisposed)
