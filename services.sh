@@ -5,9 +5,12 @@
 here=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 PGDATA=${PGDATA:-/tmp/dalrilix-pg}
-psql_() { "$PGBIN/psql" -h 127.0.0.1 -U postgres -v ON_ERROR_STOP=1 -q "$@"; }
+psql_() { PGOPTIONS="-c client_min_messages=warning" "$PGBIN/psql" -h 127.0.0.1 -U postgres -v ON_ERROR_STOP=1 -q "$@"; }
 
-if ! "$PGBIN/pg_isready" -h 127.0.0.1 -p 5432 -q; then
+if ! runuser -u postgres -- "$PGBIN/pg_ctl" -D "$PGDATA" status >/dev/null 2>&1; then
+  # Debian's own cluster would hold the port.
+  command -v pg_lsclusters >/dev/null && pg_lsclusters -h | awk '$4 == "online" {print $1, $2}' |
+    while read -r version cluster; do pg_ctlcluster "$version" "$cluster" stop; done
   rm -rf "$PGDATA"; install -d -o postgres "$PGDATA"
   runuser -u postgres -- "$PGBIN/initdb" -D "$PGDATA" -A trust -U postgres >/dev/null
   runuser -u postgres -- "$PGBIN/pg_ctl" -D "$PGDATA" -l "$PGDATA/log" -w \

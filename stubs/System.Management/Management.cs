@@ -1,6 +1,6 @@
 // Stand-in for System.Management (WMI), which Mono leaves unimplemented. It holds only what
 // C_JaltaTor calls: a logical disk's VolumeSerialNumber and Win32_Processor's ProcessorId, both read
-// from this machine (/etc/machine-id and /proc/cpuinfo).
+// from this machine (/etc/machine-id, or the boot id where it has none, and /proc/cpuinfo).
 using System.Collections;
 using System.Collections.Generic;
 using System.IO;
@@ -26,7 +26,7 @@ namespace System.Management
         {
             if (path.StartsWith("win32_logicaldisk", StringComparison.OrdinalIgnoreCase))
             {
-                string id = File.ReadAllText("/etc/machine-id").Trim();
+                string id = File.ReadAllText(File.Exists("/etc/machine-id") ? "/etc/machine-id" : "/proc/sys/kernel/random/boot_id").Trim();
                 values["VolumeSerialNumber"] = id.Substring(0, 8).ToUpperInvariant();
             }
         }
