@@ -169,24 +169,28 @@ Public Class F_ArticlesMF
                             RAM = CNSQL.ExecuteNonQuery
 
                             RAff = RAff + RAM
-                            'Actualitzem files amb podem Cclavec='C' amb el grup
-                            SQL = "UPDATE ATIPICAS SET DFECINI = " & CDFecIni_Nou & ", DFECFIN = " & CDFecFi_Nou & " WHERE CCLAVEC = 'C' AND CCLAVEA = ? AND CREF = ? AND NMODOP = " & CInt(row_Atipiques("NMODOP")) & " AND CCODDIV = ?"
+                            If ActDatFM Then
+                                'Actualitzem files amb podem Cclavec='C' amb el grup
+                                SQL = "UPDATE ATIPICAS SET DFECINI = " & CDFecIni_Nou & ", DFECFIN = " & CDFecFi_Nou & " WHERE CCLAVEC = 'C' AND CCLAVEA = ? AND CREF = ? AND NMODOP = " & CInt(row_Atipiques("NMODOP")) & " AND CCODDIV = ?"
 
-                            CNSQL = FPE.CreateCommand
-                            CNSQL.CommandText = SQL
-                            CNSQL.Transaction = TR
-                            CNSQL.Parameters.AddWithValue("CCLAVEA", CType(row_Atipiques("CCLAVEA"), String).Trim)
-                            CNSQL.Parameters.AddWithValue("CREF", CType(row_Atipiques("CREF"), String).Trim)
-                            CNSQL.Parameters.AddWithValue("CCODDIV", CType(row_Atipiques("CCODDIV"), String).Trim)
-                            RAM = CNSQL.ExecuteNonQuery
+                                CNSQL = FPE.CreateCommand
+                                CNSQL.CommandText = SQL
+                                CNSQL.Transaction = TR
+                                CNSQL.Parameters.AddWithValue("CCLAVEA", CType(row_Atipiques("CCLAVEA"), String).Trim)
+                                CNSQL.Parameters.AddWithValue("CREF", CType(row_Atipiques("CREF"), String).Trim)
+                                CNSQL.Parameters.AddWithValue("CCODDIV", CType(row_Atipiques("CCODDIV"), String).Trim)
+                                RAM = CNSQL.ExecuteNonQuery
+                            End If
 
-                            ' Stamps the article with the new start date as its update date.
-                            SQL = "UPDATE ARTICULO SET DACTUALIZA = " & CDFecIni_Nou & " WHERE CREF = ?"
-                            CNSQL = FPE.CreateCommand
-                            CNSQL.CommandText = SQL
-                            CNSQL.Transaction = TR
-                            CNSQL.Parameters.AddWithValue("CREF", CType(row_Atipiques("CREF"), String).Trim)
-                            RAM = CNSQL.ExecuteNonQuery
+                            If Actualitzar Then
+                                ' Stamps the article with the new start date as its update date.
+                                SQL = "UPDATE ARTICULO SET DACTUALIZA = " & CDFecIni_Nou & " WHERE CREF = ?"
+                                CNSQL = FPE.CreateCommand
+                                CNSQL.CommandText = SQL
+                                CNSQL.Transaction = TR
+                                CNSQL.Parameters.AddWithValue("CREF", CType(row_Atipiques("CREF"), String).Trim)
+                                RAM = CNSQL.ExecuteNonQuery
+                            End If
                         Next
                     End If
                     TR.Commit()

@@ -49,7 +49,8 @@ Public Class TarifaTests
         Assert.Equal(15.0, CDbl(Fila(P, "A1").Cells("NPRECIO_NUEVO").Value))
 
         M_Principal.AZ_5333883349634344 = 19620328
-        Programa.Contestar("Yes", "No", "No", "OK")
+        ' No to the customers' own dates, yes to the articles' modification date.
+        Programa.Contestar("Yes", "No", "Yes", "OK")
         Programa.Ui(Sub() P.B_Sortir.PerformClick())
 
         Assert.Contains("Actualitzar Preus...: Actualitzats 2 registres.", Programa.Vistos)
@@ -58,6 +59,7 @@ Public Class TarifaTests
         Assert.Equal(30D, CDec(Preu("G2", "A1")))
         Assert.Equal(#12/31/2027#, Programa.Executar(Programa.Dades("01"), "SELECT DFECFIN FROM ATIPICAS WHERE CCODCLI = 'G1' AND CREF = 'A1'"))
         Assert.Equal(#1/1/2027#, Programa.Executar(Programa.Dades("01"), "SELECT DACTUALIZA FROM ARTICULO WHERE CREF = 'A1'"))
+        Assert.Equal(#12/31/2026#, Programa.Executar(Programa.Dades("01"), "SELECT DFECFIN FROM ATIPICAS WHERE CCLAVEC = 'C' AND CREF = 'A1'"))
     End Sub
 
     <Fact>
