@@ -14,6 +14,7 @@ fi
 dotnet build "$here/DalriLix.sln" -nologo -v q || { echo "0 passed, 1 failed"; exit 1; }
 source "$here/services.sh"
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd
+for _ in $(seq 50); do lpstat -r >/dev/null 2>&1 && break; sleep 0.2; done
 lpstat -d 2>/dev/null | grep -q PDF || { lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null; lpadmin -d PDF; }
 export MONO_IOMAP=all LANG=ca_ES.UTF-8 LC_NUMERIC=C
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
