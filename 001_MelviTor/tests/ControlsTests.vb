@@ -31,6 +31,23 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub TheDatePickerShowsItsBackColor()
+        Dim Form As New Form
+        Dim Data As New DateTimePickerBC With {.ShowCheckBox = True}
+        Form.Controls.Add(Data)
+        Form.Show()
+        For Each Fons As Color In {Color.PaleVioletRed, Color.White}
+            Data.BackColor = Fons
+            Data.Refresh()
+            Using Captura As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(Captura)
+                g.CopyFromScreen(Data.PointToScreen(New Point(Data.Width \ 2, 4)), Point.Empty, New Size(1, 1))
+                Assert.Equal(Fons.ToArgb(), Captura.GetPixel(0, 0).ToArgb())
+            End Using
+        Next
+        Form.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub AGridOfManyRowsPrintsOnSeveralPagesWithEveryRowOnce()
         Dim Graella As New DataGridView With {.AllowUserToAddRows = False}
         Graella.Columns.Add("CREF", "Article")
