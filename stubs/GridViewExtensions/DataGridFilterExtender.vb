@@ -51,7 +51,7 @@ Namespace GridViewExtensions
                 _grid = value
                 AddHandler _grid.ColumnAdded, AddressOf Columns_Changed
                 AddHandler _grid.ColumnRemoved, AddressOf Columns_Changed
-                AddHandler _grid.ColumnWidthChanged, AddressOf Columns_Changed
+                AddHandler _grid.ColumnWidthChanged, Sub() Colocar()
                 AddHandler _grid.ColumnDisplayIndexChanged, AddressOf Columns_Changed
                 AddHandler _grid.Scroll, Sub() Colocar()
             End Set
