@@ -39,12 +39,18 @@ Public Class DataGridViewPrinter
     ''' Draws one page and returns True while rows remain for another page.
     ''' </summary>
     Public Function DrawDataGridView(ByVal g As Graphics) As Boolean
+        ' Es dibuixa en punts: sobre una impressora, libgdiplus posa i mesura el text en punts
+        ' sigui quina sigui la unitat de la pàgina. Els marges i el paper són en centèsimes de polzada.
+        g.PageUnit = GraphicsUnit.Point
+        Const Punts As Single = 0.72F
         Dim Marges As Margins = Document.DefaultPageSettings.Margins
         Dim Mida As Size = MidaPagina()
-        Dim Esquerra As Single = Marges.Left
-        Dim Dalt As Single = Marges.Top
-        Dim AmpleUtil As Single = Mida.Width - Marges.Left - Marges.Right
-        Dim Baix As Single = Mida.Height - Marges.Bottom
+        Dim MargeEsquerre As Single = Marges.Left * Punts
+        Dim MargeDalt As Single = Marges.Top * Punts
+        Dim Esquerra As Single = MargeEsquerre
+        Dim Dalt As Single = MargeDalt
+        Dim AmpleUtil As Single = (Mida.Width - Marges.Left - Marges.Right) * Punts
+        Dim Baix As Single = (Mida.Height - Marges.Bottom) * Punts
 
         If Pagina = 0 Then Preparar(g, AmpleUtil)
         Pagina += 1
@@ -58,14 +64,14 @@ Public Class DataGridViewPrinter
 
         If AmbPagines Then
             Dim TextPagina As String = "Pàgina " & Pagina.ToString
-            g.DrawString(TextPagina, Font, Brushes.Black, Marges.Left + AmpleUtil - g.MeasureString(TextPagina, Font).Width, Dalt)
+            g.DrawString(TextPagina, Font, Brushes.Black, MargeEsquerre + AmpleUtil - g.MeasureString(TextPagina, Font).Width, Dalt)
             Dalt += g.MeasureString(TextPagina, Font).Height + 4
         End If
 
         If AmbTitol AndAlso Pagina = 1 Then
             Dim MidaTitol As SizeF = g.MeasureString(Titol, FontTitol, CInt(AmpleUtil))
             Using Pinzell As New SolidBrush(ColorTitol)
-                g.DrawString(Titol, FontTitol, Pinzell, New RectangleF(Marges.Left + (AmpleUtil - MidaTitol.Width) / 2, Dalt, MidaTitol.Width + 1, MidaTitol.Height))
+                g.DrawString(Titol, FontTitol, Pinzell, New RectangleF(MargeEsquerre + (AmpleUtil - MidaTitol.Width) / 2, Dalt, MidaTitol.Width + 1, MidaTitol.Height))
             End Using
             Dalt += MidaTitol.Height + 8
         End If
@@ -86,7 +92,7 @@ Public Class DataGridViewPrinter
             Dim Fila As DataGridViewRow = Graella.Rows(FilaActual)
             If Fila.Visible Then
                 ' Sempre cap almenys una fila per pàgina.
-                If Dalt + AlcadaFila > Baix AndAlso Dalt > Marges.Top + AlcadaFila * 2 Then Return True
+                If Dalt + AlcadaFila > Baix AndAlso Dalt > MargeDalt + AlcadaFila * 2 Then Return True
                 X = Esquerra
                 For i As Integer = 0 To Columnes.Count - 1
                     Dim Cella As DataGridViewCell = Fila.Cells(Columnes(i).Index)

@@ -1,3 +1,5 @@
+Imports System.Diagnostics
+
 ''' <summary>Tarifa (F_ArticlesMF): hidden in the menu, opened with Alt+T.</summary>
 <Collection("Programa")>
 Public Class TarifaTests
@@ -91,12 +93,29 @@ Public Class TarifaTests
     <Fact>
     Public Sub ThePriceListPrintsOnThePrinter()
         Dim P = Obrir("Grup U")
-        Dim Pagines As Integer = 0
-        AddHandler P.MyPrintDocument.PrintPage, Sub() Pagines += 1
+        ' cups-pdf writes each job to the PDF folder in the home of the user who printed it.
+        Dim Carpeta As String = IO.Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim Abans As Date = Date.Now.AddSeconds(-1)
         Programa.Contestar("OK")
         Programa.Ui(Sub() P.B_Imprimir.PerformClick())
 
-        Assert.Equal(1, Pagines)
-        Assert.Equal(1, Programa.Vistos.Count)
+        Dim Text As String = ""
+        For Intent As Integer = 1 To 100
+            Dim Pdf = If(IO.Directory.Exists(Carpeta), New IO.DirectoryInfo(Carpeta).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= Abans).OrderBy(Function(f) f.LastWriteTime).LastOrDefault(), Nothing)
+            If Pdf IsNot Nothing Then
+                Using Proces = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & Pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Text = Proces.StandardOutput.ReadToEnd()
+                    Proces.WaitForExit()
+                End Using
+                If Text.Contains("Pàgina 1") Then Exit For
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+
+        Assert.Contains("Pàgina 1", Text)
+        Assert.Contains("Llista de Preus: Grup U", Text)
+        Assert.Contains("Preu Actual", Text)
+        Assert.Matches("A1 .*Poma.* 10[,.]00", Text)
+        Assert.Matches("B1 .*Col.* 20[,.]00", Text)
     End Sub
 End Class
