@@ -204,6 +204,7 @@ Public Class F_ConsultesMF
     Private Sub Refrescar() Implements M_Interfaces.IForms.Refrescar
         Me.Cursor = Cursors.WaitCursor
         DA_GridM.Dispose()
+        G_ConsultesM.DataSource = Nothing
         DT_GridM.Columns.Clear()
         DT_GridM.Clear()
         G_ConsultesM_Init()
@@ -696,6 +697,7 @@ Public Class F_ConsultesMF
                 Using Lector As System.Xml.XmlReader = System.Xml.XmlReader.Create(fotfdialog.FileName, Opcions_Xml)
                     dts.ReadXml(Lector)
                 End Using
+                G_ConsultesM.DataSource = Nothing
                 BS_GridM.DataSource = dts
                 ' Must match the table name used when saving.
                 BS_GridM.DataMember = "Consulta"

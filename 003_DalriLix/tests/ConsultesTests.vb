@@ -91,4 +91,28 @@ Public Class ConsultesTests
         Assert.Equal("B1", Programa.Ui(Function() Trim(P.G_ConsultesM.Rows(2).Cells("cref").Value)))
         Assert.Equal(GetType(Decimal), Programa.Ui(Function() P.G_ConsultesM.Columns("npvp").ValueType))
     End Sub
+
+    ''' <summary>The visible captions, then each row's trimmed cells, joined with "|".</summary>
+    Private Shared Function Graella(P As F_ConsultesMF) As String()
+        Return Programa.Ui(Function()
+                               P.G_ConsultesM.Refresh()
+                               Dim Columnes = P.G_ConsultesM.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToArray()
+                               Return {String.Join("|", Columnes.Select(Function(c) c.HeaderText))}.Concat(P.G_ConsultesM.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join("|", Columnes.Select(Function(c) Trim(r.Cells(c.Index).FormattedValue))))).ToArray()
+                           End Function)
+    End Function
+
+    <Fact>
+    Public Sub AnotherQueryInTheSameScreenBringsItsOwnColumns()
+        M_Principal.AZ_5333883349634344 = 19620328
+        Dim P = Obrir("articles.sql")
+        Dim Articles = Graella(P)
+        Assert.Equal("Article|Descripció|IVA|PVP net|PVP brut", Articles(0))
+
+        Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "tarifes.sql")
+        Assert.Equal({"Article|Grup|Preu", "A1|G1|10,00", "A1|G2|30,00", "B1|G1|20,00"}, Graella(P))
+
+        Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "articles.sql")
+        Assert.Equal(Articles, Graella(P))
+        Assert.Empty(Programa.Vistos)
+    End Sub
 End Class
