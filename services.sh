@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Starts what DalriLix needs on this machine: PostgreSQL on 127.0.0.1:5432 (in place of the FoxPro
-# files and the Jet licence store) with its databases and schema, and the refusing licence service on
-# 127.0.0.1:8089. Sourced by start.sh and .ci/run; leaves http_proxy pointing at the licence stand-in.
+# files and the Jet licence store) with its databases and schema, the FoxPro SQL stand-in in front of it
+# on 127.0.0.1:5435, and the refusing licence service on 127.0.0.1:8089. Sourced by start.sh and .ci/run; leaves http_proxy pointing at the licence stand-in.
 here=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 PGDATA=${PGDATA:-/tmp/dalrilix-pg}
@@ -26,8 +26,12 @@ done
 psql_ -d postgres -c "DROP DATABASE IF EXISTS zaltarex" -c "CREATE DATABASE zaltarex"
 psql_ -d zaltarex -f "$here/003_DalriLix/db/zaltarex.sql"
 
-if ! (exec 3<>/dev/tcp/127.0.0.1/8089) 2>/dev/null; then
-  python3 "$here/stubs/licence-server/server.py" 8089 &
-  for _ in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/8089) 2>/dev/null && break; sleep 0.1; done
-fi
+start_() { # port, command...
+  if ! (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null; then
+    "${@:2}" &
+    for _ in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null && break; sleep 0.1; done
+  fi
+}
+start_ 5435 python3 "$here/stubs/foxpro-sql/proxy.py" 5435 5432
+start_ 8089 python3 "$here/stubs/licence-server/server.py" 8089
 export http_proxy=http://127.0.0.1:8089

@@ -118,4 +118,23 @@ Public Class TarifaTests
         Assert.Matches("A1 .*Poma.* 10[,.]00", Text)
         Assert.Matches("B1 .*Col.* 20[,.]00", Text)
     End Sub
+
+    <Fact>
+    Public Sub AfegirListsEachArticleWithoutOwnPricesThatTheGroupLacks()
+        ' B2 has its own proposed prices; A1 and B1 are already listed for Grup U.
+        Programa.Executar(Programa.Dades("01"), "INSERT INTO ARTICULO (CREF, CDETALLE, CCODFAM, NPVP, LPRECPROP1) VALUES ('B2', 'Enciam', 'F2', 3, 1)")
+        Programa.Executar(Programa.Dades("01"), "UPDATE ARTICULO SET NPVP = 12.3456 WHERE CREF = 'A2'")
+        M_Principal.AZ_5333883349634344 = 19620328
+        Dim P = Obrir("Grup U")
+        Programa.Contestar("Yes", "OK")
+        Programa.Ui(Sub() P.B_Afegir.PerformClick())
+
+        Assert.Contains("Actualitzar Preus...: Actualitzats 1 registres.", Programa.Vistos)
+        Assert.Equal(12.35D, CDec(Preu("G1", "A2")))
+        Assert.Equal(#12/30/1899#, Programa.Executar(Programa.Dades("01"), "SELECT DFECINI FROM ATIPICAS WHERE CCODCLI = 'G1' AND CREF = 'A2'"))
+        Assert.Null(Preu("G1", "B2"))
+        Assert.Equal(10D, CDec(Preu("G1", "A1")))
+        Assert.Equal(3, Programa.Ui(Function() P.G_ArtM.Rows.Count))
+        Assert.Equal(12.35, CDbl(Fila(P, "A2").Cells("NPRECIO").Value))
+    End Sub
 End Class
