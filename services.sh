@@ -1,7 +1,8 @@
 #!/usr/bin/env bash
 # Starts what DalriLix needs on this machine: PostgreSQL on 127.0.0.1:5432 (in place of the FoxPro
 # files and the Jet licence store) with its databases and schema, the FoxPro SQL stand-in in front of it
-# on 127.0.0.1:5435, and the refusing licence service on 127.0.0.1:8089. Sourced by start.sh and .ci/run; leaves http_proxy pointing at the licence stand-in.
+# on 127.0.0.1:5435, and the refusing licence service on 127.0.0.1:8089. Sourced by start.sh and
+# .ci/run; leaves http_proxy pointing at the licence stand-in.
 here=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 PGDATA=${PGDATA:-/tmp/dalrilix-pg}
