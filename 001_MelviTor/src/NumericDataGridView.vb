@@ -47,8 +47,8 @@ Public Class NumericDataGridView
 
         If (e.KeyCode = Keys.Enter) Then
 
-            ' Enter is declined here, so the base grid handling of Enter never runs for it.
-            Return False
+            ' Enter moves down here too, as in ProcessDialogKey, instead of the base grid handling.
+            Return Me.ProcessDownKey(e.KeyData)
         End If
 
         Return MyBase.ProcessDataGridViewKey(e)

@@ -53,9 +53,9 @@ Public Class F_ArticlesIvaMF
         CMD = FPE.CreateCommand
         CMD.CommandText = CArtM()
         ' An empty original IVA loads every article with no parameter. This must match the
-        ' condition in CArtM.
+        ' condition in CArtM. A typed rate that is not in the list matches no article.
         If CMB_IVA_ORI.Text <> "" Then
-            CMD.Parameters.AddWithValue("@CTIPOIVA", CMB_IVA_ORI.SelectedValue.ToString)
+            CMD.Parameters.AddWithValue("@CTIPOIVA", Convert.ToString(CMB_IVA_ORI.SelectedValue))
         End If
 
         DA_ArtM.SelectCommand = CMD
@@ -288,8 +288,9 @@ Public Class F_ArticlesIvaMF
 
         ' Setting the destination equal to the origin makes every _NOU column start equal to the
         ' original, so nothing shows as changed after a reload. Changing this selection can also
-        ' raise CMB_IVA_DEST_SelectedIndexChanged, which recalculates the rows.
-        CMB_IVA_DEST.SelectedValue = CMB_IVA_ORI.SelectedValue
+        ' raise CMB_IVA_DEST_SelectedIndexChanged, which recalculates the rows. An original rate
+        ' that is empty or not in the list leaves the destination as it is.
+        If CMB_IVA_ORI.SelectedValue IsNot Nothing Then CMB_IVA_DEST.SelectedValue = CMB_IVA_ORI.SelectedValue
 
         If G_ArtM.RowCount >= 0 Then
 
@@ -429,9 +430,9 @@ Public Class F_ArticlesIvaMF
     Private Sub CMB_IVA_ORI_LostFocus(sender As Object, e As System.EventArgs) Handles CMB_IVA_ORI.LostFocus
 
         Refrescar()
-        ' The combo text (the NPORCIVA display) is converted implicitly to a Double, so it must be
-        ' numeric.
-        PorcIvaAbans = CMB_IVA_ORI.Text
+        ' The combo text (the NPORCIVA display) is converted implicitly to a Double when it is
+        ' numeric. An empty box, which lists every article, keeps the last rate.
+        If IsNumeric(CMB_IVA_ORI.Text) Then PorcIvaAbans = CMB_IVA_ORI.Text
 
     End Sub
 
@@ -439,7 +440,7 @@ Public Class F_ArticlesIvaMF
 
 
         Refrescar()
-        PorcIvaAbans = CMB_IVA_ORI.Text
+        If IsNumeric(CMB_IVA_ORI.Text) Then PorcIvaAbans = CMB_IVA_ORI.Text
 
     End Sub
 
@@ -710,6 +711,7 @@ Public Class F_ArticlesIvaMF
 
     Private Sub G_ArtM_DoubleClick(sender As Object, e As System.EventArgs) Handles G_ArtM.DoubleClick
         Dim GRV As DataGridViewRow = G_ArtM.CurrentRow
+        If GRV Is Nothing Then Exit Sub
 
         ' Copying the originals back makes RowPostPaint paint the row white, so the save no longer
         ' counts it as a change.

@@ -325,7 +325,8 @@ Public Class F_ArticlesMF
     End Function
     ''' <summary>
     ''' The group and family filters are added only when their combo text is non-empty, and in this
-    ''' order, matching the ? marks. The _NUEVO columns start as copies of the stored values. The
+    ''' order, matching the ? marks; a typed text that is not in the list matches no entry. The
+    ''' _NUEVO columns start as copies of the stored values. The
     ''' grid edits those copies and keeps the originals for comparison and for the WHERE clause on
     ''' save.
     ''' </summary>
@@ -337,13 +338,13 @@ Public Class F_ArticlesMF
             SqlG = ""
         Else
             SqlG = " AND AT.CCODCLI = ?"
-            CMD.Parameters.AddWithValue("CCODCLI", CMB_GRUP.SelectedValue.ToString)
+            CMD.Parameters.AddWithValue("CCODCLI", Convert.ToString(CMB_GRUP.SelectedValue))
         End If
         If CMB_FAMILIA.Text = "" Then
             SqlF = ""
         Else
             SqlF = " AND AR.CCODFAM = ?"
-            CMD.Parameters.AddWithValue("CCODFAM", CMB_FAMILIA.SelectedValue.ToString)
+            CMD.Parameters.AddWithValue("CCODFAM", Convert.ToString(CMB_FAMILIA.SelectedValue))
         End If
 
 
@@ -508,8 +509,12 @@ Public Class F_ArticlesMF
         CMD.Parameters.AddWithValue("CCODDIV", ccoddiv)
         Reader = CMD.ExecuteReader
 
-        If Reader.Read Then Return True
-        Return False
+        Try
+            If Reader.Read Then Return True
+            Return False
+        Finally
+            Reader.Close() : CMD.Dispose()
+        End Try
 
     End Function
     ''' <summary>
@@ -835,6 +840,7 @@ Public Class F_ArticlesMF
     Private Sub G_ArtM_DoubleClick(sender As Object, e As EventArgs) Handles G_ArtM.DoubleClick
         Dim row As DataGridViewRow
         row = G_ArtM.CurrentRow
+        If row Is Nothing Then Exit Sub
         row.Cells("NPRECIO_NUEVO").Value = row.Cells("NPRECIO").Value
         row.Cells("DFECINI_NUEVO").Value = row.Cells("DFECINI").Value
         row.Cells("DFECFIN_NUEVO").Value = row.Cells("DFECFIN").Value

@@ -403,6 +403,7 @@ Public Class F_ConsultesMF
                 LibExcel = Nothing
             End If
             If ApExcel IsNot Nothing Then
+                ApExcel.Quit()
                 ApExcel = Nothing
             End If
             Return False
@@ -466,9 +467,10 @@ Public Class F_ConsultesMF
                 End Select
             Next
             ' Example: 2 ROW fields and 1 COLUMN field give ROW_total = 4 and COL_total = 2.
-            ' Column keys then start at sheet column 4 and row keys start at sheet row 2.
+            ' Column keys then start at sheet column 4 and row keys start at sheet row 2. Without
+            ' a COLUMN field, row 1 still holds the captions.
             ROW_total = n_camps_dinamica_ROW + 2
-            COL_total = n_camps_dinamica_COLUMN + 1
+            COL_total = Math.Max(n_camps_dinamica_COLUMN, 1) + 1
             'Excel va dels camps actuals
             n_fields = ElGrid.ColumnCount
             m_registres = ElGrid.RowCount
@@ -617,8 +619,8 @@ Public Class F_ConsultesMF
 
             'BOLD
 
-            rangTotal = "1:" & n_camps_dinamica_COLUMN
-            ' Bolds the header rows that hold column keys, one per COLUMN field.
+            rangTotal = "1:" & COL_total - 1
+            ' Bolds the header rows: the column keys, one row per COLUMN field, and the captions.
             rang = FolExcel.Rows(rangTotal)
             rang.Font.Bold = 1
             FolExcel.Columns.AutoFit()
@@ -637,6 +639,7 @@ Public Class F_ConsultesMF
                 LibExcel = Nothing
             End If
             If ApExcel IsNot Nothing Then
+                ApExcel.Quit()
                 ApExcel = Nothing
             End If
             Return False
@@ -660,8 +663,11 @@ Public Class F_ConsultesMF
                 dts.Tables.Add(DT_GridM)
                 ' The schema is written along with the data so that reloading restores the column
                 ' types.
-                dts.WriteXml(SaveFileDialog1.FileName, Data.XmlWriteMode.WriteSchema)
-                dts.Tables.Remove(DT_GridM)
+                Try
+                    dts.WriteXml(SaveFileDialog1.FileName, Data.XmlWriteMode.WriteSchema)
+                Finally
+                    dts.Tables.Remove(DT_GridM)
+                End Try
                 dts.Dispose()
                 dts = Nothing
             End If
@@ -697,6 +703,8 @@ Public Class F_ConsultesMF
                 Using Lector As System.Xml.XmlReader = System.Xml.XmlReader.Create(fotfdialog.FileName, Opcions_Xml)
                     dts.ReadXml(Lector)
                 End Using
+                ' The loaded result is the one that Salvar writes next.
+                DT_GridM = dts.Tables("Consulta").Copy
                 G_ConsultesM.DataSource = Nothing
                 BS_GridM.DataSource = dts
                 ' Must match the table name used when saving.
@@ -725,42 +733,45 @@ Public Class F_ConsultesMF
         ' The file is read in the system's ANSI code page.
         Dim SR As New System.IO.StreamReader(arxiu, System.Text.Encoding.Default)
         Actual = 0
-        lin = SR.ReadLine
-        Do While lin <> ""
-            Actual = Actual + 1
-            ReDim Preserve Query_Format(Actual)
-            ' Every line needs at least four ';'-separated fields, and field six must be an
-            ' integer when present.
-            Substrings = lin.Split(New Char() {";"})
-            Dim_sub = Substrings.GetUpperBound(0)
-
-            With Query_Format(Actual)
-                .Field = Substrings(0)
-                .Caption = Substrings(1)
-                .Format = Substrings(2)
-                .Alignment = Substrings(3)
-                If Dim_sub > 3 Then
-                    HiHa_Taula_Dinamica = True
-                    .Dinamica = Substrings(4)
-                    If Dim_sub > 4 Then
-                        .Ordre = CInt(Substrings(5))
-                    Else
-                        .Ordre = 1
-                    End If
-                    Select Case .Dinamica
-                        Case "ROW"
-                            Files = Files + 1
-                        Case "COLUMN"
-                            Columnes = Columnes + 1
-                    End Select
-
-                End If
-            End With
-
+        Try
             lin = SR.ReadLine
-        Loop
-        'Ara farem servir Query_Format per a crear el Format
-        SR.Close()
+            Do While lin <> ""
+                Actual = Actual + 1
+                ReDim Preserve Query_Format(Actual)
+                ' Every line needs at least four ';'-separated fields, and field six must be an
+                ' integer when present.
+                Substrings = lin.Split(New Char() {";"})
+                Dim_sub = Substrings.GetUpperBound(0)
+
+                With Query_Format(Actual)
+                    .Field = Substrings(0)
+                    .Caption = Substrings(1)
+                    .Format = Substrings(2)
+                    .Alignment = Substrings(3)
+                    If Dim_sub > 3 Then
+                        HiHa_Taula_Dinamica = True
+                        .Dinamica = Substrings(4)
+                        If Dim_sub > 4 Then
+                            .Ordre = CInt(Substrings(5))
+                        Else
+                            .Ordre = 1
+                        End If
+                        Select Case .Dinamica
+                            Case "ROW"
+                                Files = Files + 1
+                            Case "COLUMN"
+                                Columnes = Columnes + 1
+                        End Select
+
+                    End If
+                End With
+
+                lin = SR.ReadLine
+            Loop
+        Finally
+            'Ara farem servir Query_Format per a crear el Format
+            SR.Close()
+        End Try
         SR.Dispose()
         SR = Nothing
         Return Actual
@@ -804,10 +815,12 @@ Public Class F_ConsultesMF
         Netejar_Format()
     End Sub
     ''' <summary>
-    ''' Clearing the array to index 0 marks "no format" for every later UBound check.
+    ''' Clearing the array to index 0 marks "no format" for every later UBound check, and the
+    ''' count of format lines goes back to 0.
     ''' </summary>
     Private Sub Netejar_Format()
         ReDim Query_Format(0)
+        Actual = 0
         HiHa_Taula_Dinamica = False
     End Sub
 End Class

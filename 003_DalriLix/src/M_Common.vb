@@ -17,9 +17,9 @@ Module M_Common
                 DGV.CurrentCell = DGV.Rows(registre).Cells(1)
             End If
         Catch ex As Exception
-            ' If the requested row index is out of range, the cursor goes to the last row instead.
-            ' Row 0 is never selected explicitly.
-            DGV.CurrentCell = DGV.Rows(DGV.Rows.Count - 1).Cells(1)
+            ' If the requested row index is out of range, the cursor goes to the last row instead,
+            ' and an empty grid keeps none. Row 0 is never selected explicitly.
+            If DGV.Rows.Count > 0 Then DGV.CurrentCell = DGV.Rows(DGV.Rows.Count - 1).Cells(1)
         End Try
     End Sub
 
@@ -34,12 +34,12 @@ Module M_Common
     End Sub
     ''' <summary>
     ''' The arrays are 1-based and index 0 is ignored. Returns the first row whose columns
-    ''' 1..Columnes all match, or 0 when none does.
+    ''' 1..Columnes all match, or 0 when none does. With no columns the first row matches.
     ''' </summary>
     Friend Function Index_Valor_Matriu(Objecte_Original(,) As String, Objecte_Valors() As String, Columnes As Integer, Registres As Integer) As Integer
         Dim Valor As Boolean
         For Registre As Integer = 1 To Registres
-            Valor = False
+            Valor = True
             For Columna As Integer = 1 To Columnes
                 If Objecte_Original(Columna, Registre) = Objecte_Valors(Columna) Then
                     Valor = True

@@ -142,7 +142,7 @@ Module M_Forms
                 Dim Tab As TabControl = CType(Control, TabControl)
                 For Each Pagina As TabPage In Tab.TabPages
                     For Each Control2 As Control In Pagina.Controls
-                        If TypeOf Control2 Is TextBox Or TypeOf Control2 Is ComboBox Or TypeOf Control2 Is CheckBox Or TypeOf Control2 Is MaskedTextBox Then
+                        If TypeOf Control2 Is TextBox Or TypeOf Control2 Is ComboBox Or TypeOf Control2 Is CheckBox Or TypeOf Control2 Is MaskedTextBox Or TypeOf Control2 Is DateTimePickerBC Then
                             AddHandler Control2.GotFocus, AddressOf Control_GotFocus
                             AddHandler Control2.LostFocus, AddressOf Control_LostFocus
                         End If

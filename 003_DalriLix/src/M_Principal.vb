@@ -45,17 +45,20 @@ Module M_Principal
 
     ''' <summary>
     ''' The ini file needs at least four lines: data path, company code, ODBC connection string
-    ''' prefix and decimal count. LineInput throws if the file is shorter. RutaLocal must end with a
-    ''' separator.
+    ''' prefix and decimal count. LineInput throws if the file is shorter, and the file is closed
+    ''' all the same. RutaLocal must end with a separator.
     ''' </summary>
     Friend Sub Llegir_Fitxer_INI()
         Dim Fitxer_Temp(4) As String
         Dim Contador_linia As Short
         FileOpen(1, RutaLocal & INI, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
-        For Contador_linia = 1 To 4
-            Fitxer_Temp(Contador_linia) = LineInput(1)
-        Next
-        FileClose(1)
+        Try
+            For Contador_linia = 1 To 4
+                Fitxer_Temp(Contador_linia) = LineInput(1)
+            Next
+        Finally
+            FileClose(1)
+        End Try
         RutaFP = Fitxer_Temp(1)
         EmpresaFP = Fitxer_Temp(2)
         ConexioFP = Fitxer_Temp(3)

@@ -70,6 +70,18 @@ Public Class ConsultesTests
         M_Principal.AZ_5333883349634344 = 19620328
         Dim P = Obrir("tarifes.sql")
         Assert.Equal({"Article|Grup|G1|G2|", "A1||10,0000|30,0000|", "B1||20,0000||", "||||"}, Excel(P))
+
+        ' Without a COLUMN field every value of a row lands in one column, under a caption row.
+        Dim Format As String = M_Principal.RutaLocal.Replace("\", "/") & "sql/senscol.fmt"
+        IO.File.WriteAllLines(Format, {"cref;Article;TEXT;LEFT;ROW;1", "ccodcli;Grup;TEXT;LEFT", "nprecio;Preu;#,##0.00;RIGHT;VALUE"})
+        Try
+            Programa.Contestar("OK")
+            Programa.Ui(Sub() P.CMB_FORMAT.Text = "senscol.fmt")
+            Assert.Equal({"Article|||", "A1||30,0000|", "B1||20,0000|", "|||"}, Excel(P))
+            Assert.Empty(Programa.Vistos)
+        Finally
+            IO.File.Delete(Format)
+        End Try
     End Sub
 
     <Fact>
@@ -90,6 +102,18 @@ Public Class ConsultesTests
         Assert.Equal(3, Programa.Ui(Function() P.G_ConsultesM.Rows.Count))
         Assert.Equal("B1", Programa.Ui(Function() Trim(P.G_ConsultesM.Rows(2).Cells("cref").Value)))
         Assert.Equal(GetType(Decimal), Programa.Ui(Function() P.G_ConsultesM.Columns("npvp").ValueType))
+
+        ' After another query, a loaded result is what is saved again.
+        Programa.Ui(Sub()
+                        P.CMB_CONSULTA.SelectedItem = "tarifes.sql"
+                        P.CMB_FORMAT.Text = "articles.fmt"
+                    End Sub)
+        Programa.Contestar(Fitxer)
+        Programa.Ui(Sub() P.B_Recuperar.PerformClick())
+        Dim Fitxer2 As String = Fitxer.Replace(".xml", "b.xml")
+        Programa.Contestar(Fitxer2)
+        Programa.Ui(Sub() P.B_SAVE.PerformClick())
+        Assert.Contains("Poma", IO.File.ReadAllText(Fitxer2))
     End Sub
 
     ''' <summary>The visible captions, then each row's trimmed cells, joined with "|".</summary>
@@ -104,15 +128,26 @@ Public Class ConsultesTests
     <Fact>
     Public Sub AnotherQueryInTheSameScreenBringsItsOwnColumns()
         M_Principal.AZ_5333883349634344 = 19620328
-        Dim P = Obrir("articles.sql")
-        Dim Articles = Graella(P)
-        Assert.Equal("Article|Descripció|IVA|PVP net|PVP brut", Articles(0))
+        Dim SenseFormat As String = M_Principal.RutaLocal.Replace("\", "/") & "sql/sensefmt.sql"
+        IO.File.WriteAllText(SenseFormat, "SELECT CREF, CDETALLE FROM ARTICULO ORDER BY CREF")
+        Try
+            Programa.Contestar("OK")
+            Dim P = Obrir("articles.sql")
+            Dim Articles = Graella(P)
+            Assert.Equal("Article|Descripció|IVA|PVP net|PVP brut", Articles(0))
 
-        Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "tarifes.sql")
-        Assert.Equal({"Article|Grup|Preu", "A1|G1|10,00", "A1|G2|30,00", "B1|G1|20,00"}, Graella(P))
+            Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "tarifes.sql")
+            Assert.Equal({"Article|Grup|Preu", "A1|G1|10,00", "A1|G2|30,00", "B1|G1|20,00"}, Graella(P))
 
-        Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "articles.sql")
-        Assert.Equal(Articles, Graella(P))
-        Assert.Empty(Programa.Vistos)
+            Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "articles.sql")
+            Assert.Equal(Articles, Graella(P))
+
+            ' A query without a .fmt file after one with it.
+            Programa.Ui(Sub() P.CMB_CONSULTA.SelectedItem = "sensefmt.sql")
+            Assert.Equal({"cref|cdetalle", "A1|Poma", "A2|Pera", "B1|Col"}, Graella(P))
+            Assert.Empty(Programa.Vistos)
+        Finally
+            IO.File.Delete(SenseFormat)
+        End Try
     End Sub
 End Class

@@ -130,4 +130,28 @@ Public Class IvaTests
         Filtre("Off: Desactivar filtre")
         Assert.Null(Caixa("CREF"))
     End Sub
+
+    <Fact>
+    Public Sub ARateWithoutArticlesListsNoneAndAnEmptyOriginalRateListsEveryArticle()
+        Dim P = Obrir("1", "2")
+        Dim Files = Function() Programa.Ui(Function() P.G_ArtM.Rows.Count)
+        ' From the second row to a rate that no article has; a double click on the empty grid does nothing.
+        Programa.Ui(Sub() P.G_ArtM.CurrentCell = P.G_ArtM.Rows(1).Cells("CREF"))
+        Programa.Ui(Sub() P.CMB_IVA_ORI.SelectedValue = "3")
+        Assert.Equal(0, Files())
+        Programa.Cridar(P, "G_ArtM_DoubleClick", P.G_ArtM, EventArgs.Empty)
+
+        Dim Deixar = Sub(Text As String)
+                         Programa.Ui(Sub()
+                                         P.CMB_IVA_ORI.SelectedIndex = -1
+                                         P.CMB_IVA_ORI.Text = Text
+                                     End Sub)
+                         Programa.Cridar(P.CMB_IVA_ORI, "OnLostFocus", EventArgs.Empty)
+                     End Sub
+        Deixar("")
+        Assert.Equal(3, Files())
+        ' A rate typed that is not in the list.
+        Deixar("7")
+        Assert.Equal(0, Files())
+    End Sub
 End Class

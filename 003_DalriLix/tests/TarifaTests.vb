@@ -75,6 +75,15 @@ Public Class TarifaTests
         Programa.Ui(Sub() P.G_ArtM.CurrentCell = Fila(P, "B1").Cells("CREF"))
         Programa.Cridar(P, "G_ArtM_DoubleClick", P.G_ArtM, EventArgs.Empty)
         Assert.Equal(20.0, CDbl(Fila(P, "B1").Cells("NPRECIO_NUEVO").Value))
+
+        ' A group typed that is not in the list shows no entry; a double click on the empty grid does nothing.
+        Programa.Ui(Sub()
+                        P.CMB_GRUP.SelectedIndex = -1
+                        P.CMB_GRUP.Text = "Xyz"
+                        P.B_Refrescar.PerformClick()
+                    End Sub)
+        Assert.Equal(0, Programa.Ui(Function() P.G_ArtM.Rows.Count))
+        Programa.Cridar(P, "G_ArtM_DoubleClick", P.G_ArtM, EventArgs.Empty)
     End Sub
 
     <Fact>

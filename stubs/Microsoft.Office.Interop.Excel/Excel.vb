@@ -33,6 +33,11 @@ Namespace Microsoft.Office.Interop.Excel
                 End If
             End Set
         End Property
+
+        ''' <summary>Closes its workbooks unwritten.</summary>
+        Public Sub Quit()
+            Workbooks.Llista.Clear()
+        End Sub
     End Class
 
     Public Class Workbooks
@@ -126,6 +131,8 @@ Namespace Microsoft.Office.Interop.Excel
         Friend PerColumnes, PerFiles As Boolean
 
         Friend Sub New(ByVal aFull As Worksheet, ByVal aFila1 As Integer, ByVal aColumna1 As Integer, ByVal aFila2 As Integer, ByVal aColumna2 As Integer)
+            ' As in Excel, rows and columns start at 1.
+            If Math.Min(aFila1, aFila2) < 1 OrElse Math.Min(aColumna1, aColumna2) < 1 Then Throw New ArgumentException("No such row or column.")
             Full = aFull
             Fila1 = aFila1 : Columna1 = aColumna1 : Fila2 = aFila2 : Columna2 = aColumna2
         End Sub

@@ -364,6 +364,9 @@ Namespace ROOT.CIMV2.Win32
         Public ReadOnly Property Capabilities() As CapabilitiesValues()
             Get
                 Dim arrEnumVals As System.Array = CType(curObj("Capabilities"),System.Array)
+                If (arrEnumVals Is Nothing) Then
+                    Return Nothing
+                End If
                 ' In VB the number in the declaration is the upper bound, so Length - 1 gives an
                 ' array the same length as the source. A source of length 0 gives a bound of -1,
                 ' which is an empty array.
@@ -986,6 +989,9 @@ Namespace ROOT.CIMV2.Win32
                 ' Converted element by element, just like Capabilities. NULL_ENUM_VALUE (8) is
                 ' never produced here.
                 Dim arrEnumVals As System.Array = CType(curObj("PowerManagementCapabilities"),System.Array)
+                If (arrEnumVals Is Nothing) Then
+                    Return Nothing
+                End If
                 Dim arrToReturn(arrEnumVals.Length - 1) As PowerManagementCapabilitiesValues
                 Dim i As Integer = 0
                 i = 0
@@ -2164,8 +2170,8 @@ Namespace ROOT.CIMV2.Win32
             Public Overridable Sub CopyTo(ByVal array As System.Array, ByVal index As Integer) Implements ICollection.CopyTo
                 privColObj.CopyTo(array, index)
                 Dim nCtr As Integer
-                nCtr = 0
-                Do While (nCtr < array.Length)
+                nCtr = index
+                Do While (nCtr < index + privColObj.Count)
                     array.SetValue(New DiskDrive(CType(array.GetValue(nCtr),System.Management.ManagementObject)), nCtr)
                     nCtr = (nCtr + 1)
                 Loop
