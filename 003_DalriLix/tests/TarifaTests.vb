@@ -65,6 +65,24 @@ Public Class TarifaTests
     End Sub
 
     <Fact>
+    Public Sub TheCustomersDatesAreSavedWithoutTheArticleDateWhenAskedSo()
+        Dim P = Obrir("Grup U")
+        Programa.Ui(Sub()
+                        P.DT_Inici.Value = #1/1/2027#
+                        P.DT_Inici.Checked = True
+                        P.DT_Fi.Value = #12/31/2027#
+                    End Sub)
+        Aplicar(P, "5")
+
+        M_Principal.AZ_5333883349634344 = 19620328
+        Programa.Contestar("Yes", "Yes", "No", "OK")
+        Programa.Ui(Sub() P.B_Sortir.PerformClick())
+
+        Assert.Equal(#12/31/2027#, Programa.Executar(Programa.Dades("01"), "SELECT DFECFIN FROM ATIPICAS WHERE CCLAVEC = 'C' AND CREF = 'A1'"))
+        Assert.Equal(#2/3/2020#, Programa.Executar(Programa.Dades("01"), "SELECT DACTUALIZA FROM ARTICULO WHERE CREF = 'A1'"))
+    End Sub
+
+    <Fact>
     Public Sub TheFamilyNarrowsTheListAndADoubleClickRestoresTheRow()
         Dim P = Obrir("Grup U")
         Programa.Ui(Sub() P.CMB_FAMILIA.SelectedIndex = P.CMB_FAMILIA.FindString("Verdura"))
