@@ -22,10 +22,10 @@ fi
 # path is line 1 of dalrilix.ini), and the licence store named in c:\cospivasp\dalrilix.ini.
 for db in 'C:\FP\dbf\' 'C:\FP\dbf01\' 'C:\FP\dbf02\'; do
   psql_ -d postgres -c "DROP DATABASE IF EXISTS \"$db\"" -c "CREATE DATABASE \"$db\""
-  psql_ -d "$db" -f "$here/003_DalriLix/db/schema.sql"
+  psql_ -d "$db" -f "$here/DalriLix/db/schema.sql"
 done
 psql_ -d postgres -c "DROP DATABASE IF EXISTS zaltarex" -c "CREATE DATABASE zaltarex"
-psql_ -d zaltarex -f "$here/003_DalriLix/db/zaltarex.sql"
+psql_ -d zaltarex -f "$here/DalriLix/db/zaltarex.sql"
 
 start_() { # port, command...
   if ! (exec 3<>/dev/tcp/127.0.0.1/$1) 2>/dev/null; then

@@ -19,7 +19,7 @@ lpstat -d 2>/dev/null | grep -q PDF || { lpadmin -p PDF -E -v cups-pdf:/ -P /usr
 export MONO_IOMAP=all LANG=ca_ES.UTF-8 LC_NUMERIC=C
 runner=${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe
 passed=0; failed=0
-for t in 001_MelviTor/tests/bin/Debug/net48/MelviTor.Tests.dll 002_JaltaTor/tests/bin/Debug/net48/JaltaTor.Tests.dll 003_DalriLix/tests/bin/Debug/net48/DalriLix.Tests.dll; do
+for t in MelviTor/tests/bin/Debug/net48/MelviTor.Tests.dll JaltaTor/tests/bin/Debug/net48/JaltaTor.Tests.dll DalriLix/tests/bin/Debug/net48/DalriLix.Tests.dll; do
   out=$(mono "$runner" "$here/$t" < /dev/null 2>&1 | grep -v -E "Gtk-WARNING|fallback 'C' locale|X locale modifiers")
   echo "$out"
   line=$(echo "$out" | grep -E "Total: [0-9]+, Errors" | tail -1)
