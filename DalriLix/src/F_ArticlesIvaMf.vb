@@ -49,7 +49,7 @@ Public Class F_ArticlesIvaMF
     Private Sub G_ArtM_Init()
 
         ' Creem i omplim el Taula de dades
-        Dim CMD As New OdbcCommand
+        Dim CMD As OdbcCommand
         CMD = FPE.CreateCommand
         CMD.CommandText = CArtM()
         ' An empty original IVA loads every article with no parameter. This must match the
@@ -71,21 +71,16 @@ Public Class F_ArticlesIvaMF
 
         Dim Resposta As DialogResult = Windows.Forms.DialogResult.No
         Dim CMD As OdbcCommand
-        Dim Tipoiva_Or As String = ""
         Dim Tipoiva_Fi As String = ""
         Dim instruc As String
         Dim Registres As Long = 0
         Dim DTCambis As DataTable = Nothing
 
         Dim R_New1 As DataRow
-        Dim R1 As Double = 0
-        Dim R2 As Double = 0
-        Dim P1 As Double = 0
-        Dim P2 As Double = 0
-        Dim M1 As Double = 0
-        Dim M2 As Double = 0
-        Dim N1 As Double = 0
-        Dim N2 As Double = 0
+        Dim NPVP_NOU As Double = 0
+        Dim NPCONIVA_NOU As Double = 0
+        Dim NPREMAYOR_NOU As Double = 0
+        Dim NPMCONIVA_NOU As Double = 0
         Dim Cont2 As Long
         Dim Hi_ha_Actualitzacio As Boolean
         Dim dacfecha As String = ""
@@ -136,20 +131,15 @@ Public Class F_ArticlesIvaMF
 
                         For Each R_New1 In DTCambis.Rows
 
-                            Tipoiva_Or = R_New1.Item("CTIPOIVA").ToString()
                             Tipoiva_Fi = R_New1.Item("CTIPOIVA_NOU").ToString()
 
-                            R1 = R_New1.Item("NPVP")
                             ' The new prices are rounded again to Decimals before being written,
                             ' so the stored value matches what the grid showed.
-                            R2 = Math.Round(CDbl(R_New1.Item("NPVP_NOU")), Decimals)
-                            P1 = R_New1.Item("NPCONIVA")
-                            P2 = Math.Round(CDbl(R_New1.Item("NPCONIVA_NOU")), Decimals)
+                            NPVP_NOU = Math.Round(CDbl(R_New1.Item("NPVP_NOU")), Decimals)
+                            NPCONIVA_NOU = Math.Round(CDbl(R_New1.Item("NPCONIVA_NOU")), Decimals)
 
-                            M1 = R_New1.Item("NPREMAYOR")
-                            M2 = Math.Round(CDbl(R_New1.Item("NPREMAYOR_NOU")), Decimals)
-                            N1 = R_New1.Item("NPMCONIVA")
-                            N2 = Math.Round(CDbl(R_New1.Item("NPMCONIVA_NOU")), Decimals)
+                            NPREMAYOR_NOU = Math.Round(CDbl(R_New1.Item("NPREMAYOR_NOU")), Decimals)
+                            NPMCONIVA_NOU = Math.Round(CDbl(R_New1.Item("NPMCONIVA_NOU")), Decimals)
 
                             dacfecha = DataSqlVFP(Today)
 
@@ -161,7 +151,7 @@ Public Class F_ArticlesIvaMF
                                 ' parameters. Commas are replaced with dots so that a value such
                                 ' as 12,5 under a comma-decimal culture becomes the SQL literal
                                 ' 12.5.
-                                instruc = "UPDATE ARTICULO SET CTIPOIVA = ?, NPVP = " & Replace(R2, ",", ".") & ", NPCONIVA = " & Replace(P2, ",", ".") & ", NPREMAYOR = " & Replace(M2, ",", ".") & ", NPMCONIVA = " & Replace(N2, ",", ".")
+                                instruc = "UPDATE ARTICULO SET CTIPOIVA = ?, NPVP = " & Replace(NPVP_NOU, ",", ".") & ", NPCONIVA = " & Replace(NPCONIVA_NOU, ",", ".") & ", NPREMAYOR = " & Replace(NPREMAYOR_NOU, ",", ".") & ", NPMCONIVA = " & Replace(NPMCONIVA_NOU, ",", ".")
                                 If ActualitzarData Then
                                     instruc = instruc & ", DACTUALIZA = " & dacfecha
                                 End If
@@ -327,7 +317,6 @@ Public Class F_ArticlesIvaMF
 
         Dim CMD As OdbcCommand
 
-        CMD = New OdbcCommand
         CMD = FPE.CreateCommand
         CMD.CommandText = CIva()
 
@@ -344,7 +333,6 @@ Public Class F_ArticlesIvaMF
         CMB_IVA_ORI.ValueMember = "CTIPOIVA"
         CMB_IVA_ORI.DataSource = DT_IvaOri
 
-        CMD = New OdbcCommand
         CMD = FPE.CreateCommand
         CMD.CommandText = CIva()
 
@@ -363,11 +351,7 @@ Public Class F_ArticlesIvaMF
 
     Private Function CIva() As String
 
-        Dim instruc As String
-
-        instruc = "SELECT CTIPOIVA, NPORCIVA FROM IVAS ORDER BY NPORCIVA"
-
-        Return instruc
+        Return "SELECT CTIPOIVA, NPORCIVA FROM IVAS ORDER BY NPORCIVA"
 
     End Function
 
@@ -473,14 +457,14 @@ Public Class F_ArticlesIvaMF
         Dim ColActualiza As New DataGridViewTextBoxColumn
         Dim ColIva As New DataGridViewTextBoxColumn
         Dim ColIvaNou As New DataGridViewTextBoxColumn
-        Dim Q As New NumericDataGridViewTextBoxColumn
-        Dim W As New NumericDataGridViewTextBoxColumn
-        Dim E As New NumericDataGridViewTextBoxColumn
-        Dim R As New NumericDataGridViewTextBoxColumn
-        Dim O As New NumericDataGridViewTextBoxColumn
-        Dim Y As New NumericDataGridViewTextBoxColumn
-        Dim U As New NumericDataGridViewTextBoxColumn
-        Dim I As New NumericDataGridViewTextBoxColumn
+        Dim ColPvp As New NumericDataGridViewTextBoxColumn
+        Dim ColPvpNou As New NumericDataGridViewTextBoxColumn
+        Dim ColPvpIva As New NumericDataGridViewTextBoxColumn
+        Dim ColPvpIvaNou As New NumericDataGridViewTextBoxColumn
+        Dim ColMajor As New NumericDataGridViewTextBoxColumn
+        Dim ColMajorNou As New NumericDataGridViewTextBoxColumn
+        Dim ColMajorIva As New NumericDataGridViewTextBoxColumn
+        Dim ColMajorIvaNou As New NumericDataGridViewTextBoxColumn
 
         With ColRef
             .DataPropertyName = "CREF"
@@ -534,7 +518,7 @@ Public Class F_ArticlesIvaMF
         End With
         G_ArtM.Columns.Add(ColIvaNou)
 
-        With Q
+        With ColPvp
             .DataPropertyName = "NPVP"
             .HeaderText = "PVP net"
             .Visible = True
@@ -545,9 +529,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 5
             .Name = "NPVP"
         End With
-        G_ArtM.Columns.Add(Q)
+        G_ArtM.Columns.Add(ColPvp)
 
-        With W
+        With ColPvpNou
             .DataPropertyName = "NPVP_NOU"
             .HeaderText = "PVP net nou"
             .Visible = True
@@ -558,9 +542,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 6
             .Name = "NPVP_NOU"
         End With
-        G_ArtM.Columns.Add(W)
+        G_ArtM.Columns.Add(ColPvpNou)
 
-        With E
+        With ColPvpIva
             .DataPropertyName = "NPCONIVA"
             .HeaderText = "PVP brut"
             .Visible = True
@@ -571,9 +555,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 7
             .Name = "NPCONIVA"
         End With
-        G_ArtM.Columns.Add(E)
+        G_ArtM.Columns.Add(ColPvpIva)
 
-        With R
+        With ColPvpIvaNou
             .DataPropertyName = "NPCONIVA_NOU"
             .HeaderText = "PVP brut nou"
             .Visible = True
@@ -584,9 +568,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 8
             .Name = "NPCONIVA_NOU"
         End With
-        G_ArtM.Columns.Add(R)
+        G_ArtM.Columns.Add(ColPvpIvaNou)
 
-        With O
+        With ColMajor
             .DataPropertyName = "NPREMAYOR"
             .HeaderText = "Preu Maj. net"
             .Visible = True
@@ -597,9 +581,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 9
             .Name = "NPREMAYOR"
         End With
-        G_ArtM.Columns.Add(O)
+        G_ArtM.Columns.Add(ColMajor)
 
-        With Y
+        With ColMajorNou
             .DataPropertyName = "NPREMAYOR_NOU"
             .HeaderText = "Preu Maj. net nou"
             .Visible = True
@@ -610,9 +594,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 10
             .Name = "NPREMAYOR_NOU"
         End With
-        G_ArtM.Columns.Add(Y)
+        G_ArtM.Columns.Add(ColMajorNou)
 
-        With U
+        With ColMajorIva
             .DataPropertyName = "NPMCONIVA"
             .HeaderText = "Preu Maj. brut"
             .Visible = True
@@ -623,9 +607,9 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 11
             .Name = "NPMCONIVA"
         End With
-        G_ArtM.Columns.Add(U)
+        G_ArtM.Columns.Add(ColMajorIva)
 
-        With I
+        With ColMajorIvaNou
             .DataPropertyName = "NPMCONIVA_NOU"
             .HeaderText = "Preu Maj. brut nou"
             .Visible = True
@@ -636,7 +620,7 @@ Public Class F_ArticlesIvaMF
             .DisplayIndex = 12
             .Name = "NPMCONIVA_NOU"
         End With
-        G_ArtM.Columns.Add(I)
+        G_ArtM.Columns.Add(ColMajorIvaNou)
 
         G_ArtM.DataSource = BS_ArtM
 
@@ -697,13 +681,13 @@ Public Class F_ArticlesIvaMF
 
     Private Sub MyPrintDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles MyPrintDocument.PrintPage
 
-        Dim bln As Boolean
+        Dim more As Boolean
 
         ' DrawDataGridView returns True while rows remain, and the PrintPage event is then raised
         ' again for the next page.
-        bln = Impressora.DrawDataGridView(e.Graphics)
+        more = Impressora.DrawDataGridView(e.Graphics)
 
-        If bln = True Then
+        If more = True Then
             e.HasMorePages = True
         End If
 
