@@ -61,7 +61,7 @@ Public Class F_ArticlesMF
     ''' CMD, so it has to receive the same command the adapter runs.
     ''' </summary>
     Private Sub G_ArtM_Init()
-        Dim CMD As New OdbcCommand
+        Dim CMD As OdbcCommand
 
         CMD = FPE.CreateCommand
         CMD.CommandText = CArtM(CMD)
@@ -75,19 +75,17 @@ Public Class F_ArticlesMF
         Dim CNSQL As OdbcCommand
         Dim SQL As String
         Dim CDFecFi_Nou As String
-        Dim CDFecFi As String
         Dim CDFecIni_Nou As String
-        Dim CDFecIni As String
         Dim DT_ArtM_Canvis As DataTable
-        Dim NPRECIO_NUEVO As Double = Nothing
-        Dim NPRECIO As Double = Nothing
+        Dim NPRECIO_NUEVO As Double
+        Dim NPRECIO As Double
         Dim row_ArtM As DataGridViewRow
         Dim row_Atipiques As DataRow
         Dim RAM As Long
         Dim RAff As Long
         Dim Actualitzar As Boolean
         Dim ActDatFM As Boolean
-        Dim UnicElem As Boolean
+        Dim Hi_ha_Actualitzacio As Boolean
         DT_ArtM_Canvis = Nothing
         NPRECIO_NUEVO = 0
         NPRECIO = 0
@@ -101,15 +99,15 @@ Public Class F_ArticlesMF
                 ' Changed rows are found by the colour set in G_ArtM_RowPostPaint, not by the
                 ' DataTable row state. Only rows already painted carry that colour.
                 If row_ArtM.Cells("NPRECIO_NUEVO").Style.BackColor = Color.LightGreen Then
-                    UnicElem = True
+                    Hi_ha_Actualitzacio = True
                     Exit For
                 End If
             Next
 
             If AZ_5333883349634344 <> 19620328L Then
-                UnicElem = False
+                Hi_ha_Actualitzacio = False
             End If
-            If UnicElem Then
+            If Hi_ha_Actualitzacio Then
 
 
                 respon = MessageBox.Show("Vols actualitzar els registres a SP?", "Actualitzar Preus", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -140,12 +138,8 @@ Public Class F_ArticlesMF
                             ' The date text is put into the SQL without quotes, so DataSqlVFP must
                             ' return a complete literal.
                             CDFecIni_Nou = DataSqlVFP(CDFecIni_Nou)
-                            CDFecIni = row_Atipiques("DFECINI").ToString
-                            CDFecIni = DataSqlVFP(CDFecIni)
                             CDFecFi_Nou = row_Atipiques("DFECFIN_NUEVO").ToString
                             CDFecFi_Nou = DataSqlVFP(CDFecFi_Nou)
-                            CDFecFi = row_Atipiques("DFECFIN").ToString
-                            CDFecFi = DataSqlVFP(CDFecFi)
 
 
                             ' The old NPRECIO in the WHERE clause acts as a concurrency check. If
@@ -283,7 +277,6 @@ Public Class F_ArticlesMF
 #End Region
     Private Sub Form_Bindings()
         Dim CMD As OdbcCommand
-        CMD = New OdbcCommand
 
         CMD = FPE.CreateCommand
         CMD.CommandText = CGrupsCli()
@@ -296,7 +289,6 @@ Public Class F_ArticlesMF
         CMB_GRUP.ValueMember = "CCODIGO"
         CMB_GRUP.DataSource = DT_GrupCli
 
-        CMD = New OdbcCommand
         CMD = FPE.CreateCommand
         CMD.CommandText = CFam()
         DA_Fam.SelectCommand = CMD
@@ -310,18 +302,10 @@ Public Class F_ArticlesMF
 
     End Sub
     Private Function CGrupsCli() As String
-        Dim SQL As String
-
-        SQL = "SELECT CCODIGO, CDESCRIP FROM GRUPCLI ORDER BY CCODIGO"
-
-        CGrupsCli = SQL
+        CGrupsCli = "SELECT CCODIGO, CDESCRIP FROM GRUPCLI ORDER BY CCODIGO"
     End Function
     Private Function CFam() As String
-        Dim SQL As String
-
-        SQL = "SELECT CCODFAM, CNOMFAM FROM FAMILIAS ORDER BY CNOMFAM"
-
-        CFam = SQL
+        CFam = "SELECT CCODFAM, CNOMFAM FROM FAMILIAS ORDER BY CNOMFAM"
     End Function
     ''' <summary>
     ''' The group and family filters are added only when their combo text is non-empty, and in this
@@ -498,7 +482,6 @@ Public Class F_ArticlesMF
         Dim CMD As OdbcCommand
         Dim Reader As OdbcDataReader
 
-        SQL = ""
         SQL = "SELECT CREF FROM ATIPICAS WHERE CCLAVEC = ? AND CCODCLI = ? AND CCLAVEA = ? AND CREF = ? AND CCODDIV = ?"
         CMD = FPE.CreateCommand
         CMD.CommandText = SQL
@@ -853,26 +836,24 @@ Public Class F_ArticlesMF
     Private Sub G_ArtM_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs) Handles G_ArtM.RowPostPaint
 
         Dim SOriginal, SNou As String
-        ' These locals hide the form's date pickers of the same names. DT_Fi holds the original
-        ' end date and CDT_Fi the new one, the reverse of the start-date pair.
-        Dim DT_Inici, DT_Fi, CDT_Inici, CDT_Fi As String
+        Dim IniciOriginal, IniciNou, FiOriginal, FiNou As String
         Dim EsDiferent As Boolean = True
         Dim cell As DataGridViewCell
         SOriginal = G_ArtM.Rows(e.RowIndex).Cells("NPRECIO").Value.ToString()
         SNou = G_ArtM.Rows(e.RowIndex).Cells("NPRECIO_NUEVO").Value.ToString
-        CDT_Inici = G_ArtM.Rows(e.RowIndex).Cells("DFECINI").Value.ToString
-        DT_Inici = G_ArtM.Rows(e.RowIndex).Cells("DFECINI_NUEVO").Value.ToString
-        DT_Fi = G_ArtM.Rows(e.RowIndex).Cells("DFECFIN").Value.ToString
-        CDT_Fi = G_ArtM.Rows(e.RowIndex).Cells("DFECFIN_NUEVO").Value.ToString
+        IniciOriginal = G_ArtM.Rows(e.RowIndex).Cells("DFECINI").Value.ToString
+        IniciNou = G_ArtM.Rows(e.RowIndex).Cells("DFECINI_NUEVO").Value.ToString
+        FiOriginal = G_ArtM.Rows(e.RowIndex).Cells("DFECFIN").Value.ToString
+        FiNou = G_ArtM.Rows(e.RowIndex).Cells("DFECFIN_NUEVO").Value.ToString
 
 
         EsDiferent = False
 
         ' A cell holding this zero date gets white text, so it reads as blank on an unchanged row.
-        If CDate(DT_Inici) = #12/30/1899# Then
+        If CDate(IniciNou) = #12/30/1899# Then
             G_ArtM.Rows(e.RowIndex).Cells("DFECINI_NUEVO").Style.ForeColor = Color.White
         End If
-        If CDate(CDT_Fi) = #12/30/1899# Then
+        If CDate(FiNou) = #12/30/1899# Then
             G_ArtM.Rows(e.RowIndex).Cells("DFECFIN_NUEVO").Style.ForeColor = Color.White
         End If
 
@@ -886,14 +867,14 @@ Public Class F_ArticlesMF
             GoTo FiGestor
         End If
 
-        If DT_Inici = CDT_Inici Then
+        If IniciNou = IniciOriginal Then
             EsDiferent = False
         Else
             EsDiferent = True
             GoTo FiGestor
         End If
 
-        If DT_Fi = CDT_Fi Then
+        If FiOriginal = FiNou Then
             EsDiferent = False
         Else
             EsDiferent = True
