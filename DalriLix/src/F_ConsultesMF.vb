@@ -88,7 +88,7 @@ Public Class F_ConsultesMF
                 Actual = Carregar_Format(Arxiu_Format)
             End If
 
-            Dim Comando As New Odbc.OdbcCommand
+            Dim Comando As Odbc.OdbcCommand
             Comando = FPE.CreateCommand
 
             Comando.CommandText = SQL_Consulta
@@ -151,8 +151,7 @@ Public Class F_ConsultesMF
     ''' The strings must match the CMB_Filtre items exactly. Any other text does nothing.
     ''' </summary>
     Private Sub Filtratge(ByVal cas As String)
-        Dim Opcio_Filtri As String = cas
-        Select Case Opcio_Filtri
+        Select Case cas
             Case "Off: Desactivar filtre"
                 _extender.ClearFilters()
                 _extender.FilterBoxPosition = FilterPosition.Neither
@@ -228,7 +227,7 @@ Public Class F_ConsultesMF
             fitxer = Dir()
         Loop
     End Sub
-    Private Sub CMB_CONSULTA_LostFocus(sender As Object, e As System.EventArgs) Handles CMB_CONSULTA.LostFocus, CMB_CONSULTA.LostFocus
+    Private Sub CMB_CONSULTA_LostFocus(sender As Object, e As System.EventArgs) Handles CMB_CONSULTA.LostFocus
     End Sub
     Private Sub CMB_CONSULTA_SelectedIndexChanged(sender As Object, e As System.EventArgs) Handles CMB_CONSULTA.SelectedIndexChanged
         Refrescar()
@@ -328,7 +327,7 @@ Public Class F_ConsultesMF
             For Columna = 1 To n_fields
                 'Escriure capçaleres i format de les columnes
                 Cel = FolExcel.Columns(Columna)
-                ValorActual = ElGrid.Columns(Columna - 1).Name.ToString
+                ValorActual = ElGrid.Columns(Columna - 1).Name
                 FolExcel.Cells.Item(1, Columna) = ValorActual
                 ' Columns default to text. A format line for the column overrides this unless its
                 ' format is TEXT.
@@ -677,15 +676,15 @@ Public Class F_ConsultesMF
     End Sub
 
     Private Sub B_Recuperar_Click(sender As System.Object, e As System.EventArgs) Handles B_Recuperar.Click
-        Dim fotfdialog As New OpenFileDialog()
+        Dim OpenFileDialog1 As New OpenFileDialog()
         Try
 
-            fotfdialog.AddExtension = True
-            fotfdialog.DefaultExt = "xml"
-            fotfdialog.Filter = "Arxiu XML|*.xml"
+            OpenFileDialog1.AddExtension = True
+            OpenFileDialog1.DefaultExt = "xml"
+            OpenFileDialog1.Filter = "Arxiu XML|*.xml"
             ' A cancelled dialog leaves FileName empty, and that is the only check for cancel.
-            fotfdialog.ShowDialog()
-            If fotfdialog.FileName <> "" Then
+            OpenFileDialog1.ShowDialog()
+            If OpenFileDialog1.FileName <> "" Then
                 Netejar_Format()
                 If CMB_FORMAT.Text <> "" Then
                     Arxiu_Format = Ruta_Sql & CMB_FORMAT.Text
@@ -700,7 +699,7 @@ Public Class F_ConsultesMF
                 ' DTDs are rejected and no external resources are fetched while reading the file.
                 Opcions_Xml.DtdProcessing = System.Xml.DtdProcessing.Prohibit
                 Opcions_Xml.XmlResolver = Nothing
-                Using Lector As System.Xml.XmlReader = System.Xml.XmlReader.Create(fotfdialog.FileName, Opcions_Xml)
+                Using Lector As System.Xml.XmlReader = System.Xml.XmlReader.Create(OpenFileDialog1.FileName, Opcions_Xml)
                     dts.ReadXml(Lector)
                 End Using
                 ' The loaded result is the one that Salvar writes next.

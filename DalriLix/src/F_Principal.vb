@@ -60,7 +60,7 @@ Friend Class F_Principal
             DalriLix.M_Empreses.Assignar_Empresa(DalriLix.M_Principal.EmpresaFP)
             DalriLix.M_Principal.Modus_En_Linia = True
             Carregar_Form(Me, Nothing)
-            Me.Text = "DalriLix 1.06"
+            Me.Text = VERSIO
         Catch ex As Exception
             ' Only an ODBC error with this code clears Modus_En_Linia. Any other exception shows
             ' the offline screen only if the flag was already False, because it is set to True
@@ -68,7 +68,7 @@ Friend Class F_Principal
             If TypeOf ex Is System.Data.Odbc.OdbcException AndAlso CType(ex, System.Data.Odbc.OdbcException).ErrorCode = -2146232009 Then DalriLix.M_Principal.Modus_En_Linia = False
             If Not DalriLix.M_Principal.Modus_En_Linia Then
                 Carregar_Form(Me, Nothing)
-                Me.Text = "DalriLix 1.06. Modus OFFLINE"
+                Me.Text = VERSIO & ". Modus OFFLINE"
             Else
                 MessageBox.Show(ex.ToString & " - " & ex.Message, DalriLix.M_Principal.Rutina, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Sortir()

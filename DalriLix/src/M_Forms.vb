@@ -60,7 +60,6 @@ Module M_Forms
     ''' form's KeyPreview is on.
     ''' </summary>
     Friend Sub Teclat(SENDER As Object, e As System.Windows.Forms.KeyPressEventArgs)
-        Dim Presionada As Char
         Dim Control As Control
         Dim Control_Temp As TextBox
         Control = CType(SENDER, Form).ActiveControl
@@ -85,7 +84,6 @@ Module M_Forms
         ' TextBox. This filter also runs after the Enter and Escape handling.
         If Control.Name Like "TXTN*" Then
             Control_Temp = CType(Control, TextBox)
-            Presionada = e.KeyChar
             ' Comprova que sigui un digit o un punt
             If IsNumeric(e.KeyChar) And e.KeyChar <> "-" Then
                 ' A digit is accepted only if the resulting text is still numeric.
